@@ -983,6 +983,7 @@ Public Class Form1
                 If Not folderOfFiles = "" Then
                     TextBox1.Text = folderOfFiles
                     curFileNumber = Integer.Parse(GetSetting(appName, secName, "LastCounter", "0"))
+                    ReadFileOrReState(0, False, True)
                 End If
 
             ElseIf curFileName = "" Then
