@@ -66,7 +66,12 @@ Public Class Form1
     Private imageForPictureBox1 As Image
     Private imageForPictureBox2 As Image
     Private imageForPictureBox3 As Image
-    Private Declare Function GetAsyncKeyState Lib "user32" (ByVal vKey As Keys) As Integer
+    ''' <summary>
+    ''' Non-zero while Ctrl (Keys.ControlKey) or Shift (Keys.ShiftKey) is held.
+    ''' </summary>
+    Private Function GetAsyncKeyState(ByVal vKey As Keys) As Integer
+        Return Control.ModifierKeys And If(vKey = Keys.ShiftKey, Keys.Shift, Keys.Control)
+    End Function
 
 
     ''' <summary>
@@ -932,7 +937,7 @@ Public Class Form1
 
         Try
             Dim j As Integer
-            For j = 0 To 9
+            For j = 0 To 10
                 moveOnKey(j) = GetSetting(appName, secName, "MoveOn" + j.ToString, "")
             Next
             readSubFolderToo = (GetSetting(appName, secName, "readSubFolderToo", "0") = "1")
@@ -1204,7 +1209,7 @@ Public Class Form1
             SaveSetting(appName, secName, "ImageFolder", folderOfFiles)
             SaveSetting(appName, secName, "LastCounter", curFileNumber.ToString)
             Dim j As Integer
-            For j = 0 To 9
+            For j = 0 To 10
                 ' Each key slot is saved separately so one failure does not stop the rest.
                 Try
                     SaveSetting(appName, secName, "MoveOn" + j.ToString, moveOnKey(j).ToString)
@@ -1251,9 +1256,7 @@ Public Class Form1
             Else
                 SaveSetting(appName, secName, "SkipNSFiles", "0")
             End If
-            ' Registry value names are case-insensitive, so "PicViewMode" matches the
-            ' "picViewMode" read at load.
-            SaveSetting(appName, secName, "PicViewMode", picViewMode.ToString)
+            SaveSetting(appName, secName, "picViewMode", picViewMode.ToString)
             SaveSetting(appName, secName, "overWriteMode", overWriteMode.ToString)
             SaveSetting(appName, secName, "lastExistAction", lastExistAction.ToString)
             SaveSetting(appName, secName, "curSizeMode", curSizeMode.ToString)
