@@ -1,0 +1,91 @@
+Public Class GridTests
+    Inherits UiTest
+
+    Private Shared Function Box(form As fis.Form1, index As Integer) As PictureBox
+        Return CType(form.Panel2.Controls("P" & index), PictureBox)
+    End Function
+
+    Private Shared Function Grid3x2(form As fis.Form1) As fis.Form1
+        form.ComboBox1.SelectedIndex = 1
+        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub PagesChecksAndOpensABoxInSingleView()
+        Pictures("h"c)
+        Dim form = Grid3x2(Start())
+        Assert.Equal("Files 1-6 from 8", form.Label2.Text)
+        Assert.Equal(Listing()(5), Box(form, 5).ImageLocation)
+
+        Key(form, Keys.N)
+        Assert.Equal("Files 7-12 from 8", form.Label2.Text)
+        Assert.Equal(Listing()(7), Box(form, 1).ImageLocation)
+        Assert.Equal(Listing()(0), Box(form, 2).ImageLocation)
+        Raise(Box(form, 1), "OnDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 2, 2, 0))
+        Assert.Equal("File: 8 from 8", form.Label2.Text)
+        Key(form, Keys.Enter)
+        Assert.Equal("Files 7-12 from 8", form.Label2.Text)
+        Key(form, Keys.N)
+        Assert.Equal("Files 1-6 from 8", form.Label2.Text)
+
+        Click(Box(form, 0))
+        Assert.Equal("Selected file: " & Listing()(0) & " Checked: 1", form.StatusL.Text)
+        Click(Box(form, 0))
+        Assert.Equal("", form.StatusL.Text)
+        Key(form, Keys.A Or Keys.Control)
+        Assert.EndsWith("Checked: 6", form.StatusL.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DeleteRemovesTheCheckedBoxesAndTheListClosesUpWhileCtrlDDeletesThePage()
+        Pictures("h"c)
+        Dim form = Grid3x2(Start())
+        Dim checkedFiles = {Box(form, 1).ImageLocation, Box(form, 4).ImageLocation}
+        Click(Box(form, 1))
+        Click(Box(form, 4))
+
+        Key(form, Keys.Delete)
+
+        Assert.False(checkedFiles.Any(AddressOf File.Exists))
+        Assert.Equal("Files 1-6 from 6", form.Label2.Text)
+        Assert.Equal(Listing(), Enumerable.Range(0, 6).Select(Function(i) Box(form, i).ImageLocation).ToArray())
+        Key(form, Keys.D Or Keys.Control)
+        Assert.Empty(Listing())
+    End Sub
+
+    <Fact>
+    Public Sub ANumberKeySendsTheCheckedBoxesOrWithCtrlHeldEveryFilledBox()
+        Pictures("h"c)
+        Dim target As String = Path.Combine(Dir, "one")
+        Directory.CreateDirectory(target)
+        Setting("MoveOn1", target)
+        Dim form = Grid3x2(Start())
+        Dim checkedFiles = {Box(form, 0).ImageLocation, Box(form, 2).ImageLocation}
+        Click(Box(form, 0))
+        Click(Box(form, 2))
+
+        Key(form, Keys.D1)
+        Assert.Equal(checkedFiles.Select(AddressOf Path.GetFileName).OrderBy(Function(n) n), Directory.GetFiles(target).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
+        Assert.Equal("Files 1-6 from 6", form.Label2.Text)
+
+        Hold(form, "ctrl", Sub() Key(form, Keys.D1))
+        Assert.Equal(8, Directory.GetFiles(target).Length)
+        Assert.Empty(Listing())
+    End Sub
+
+    <Fact>
+    Public Sub ShiftHeldWhileThePointerEntersBoxesChecksThem()
+        Pictures("h"c)
+        Dim form = Grid3x2(Start())
+        Raise(Box(form, 3), "OnMouseEnter", EventArgs.Empty)
+        Assert.Equal("", form.StatusL.Text)
+
+        Hold(form, "shift", Sub()
+                                Raise(Box(form, 0), "OnMouseEnter", EventArgs.Empty)
+                                Raise(Box(form, 1), "OnMouseEnter", EventArgs.Empty)
+                            End Sub)
+
+        Assert.Equal("Selected file: " & Box(form, 1).ImageLocation & " Checked: 2", form.StatusL.Text)
+    End Sub
+End Class
