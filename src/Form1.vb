@@ -141,11 +141,6 @@ Public Class Form1
 
             Catch ex As Exception
             Finally
-                If Not imageOfPictureBox Is Nothing Then
-                    imageOfPictureBox.dispose()
-                    imageOfPictureBox = Nothing
-
-                End If
                 If Not streamForRead Is Nothing Then
                     streamForRead.Dispose()
                     streamForRead = Nothing
@@ -1434,14 +1429,19 @@ Public Class Form1
                             ' The rotated image is the one in the box now in front, and it is
                             ' saved over the current file's path.
                             If curPictureBoxView = 2 Then
+                                ' Mono's libgdiplus frees a drawn 24-bit picture twice when it is
+                                ' turned; a copy turns safely and keeps the format for saving.
+                                PictureBox2.Image = PictureBox2.Image.Clone()
                                 PictureBox2.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
                                 PictureBox2.Refresh()
                                 PictureBox2.Image.Save(curFileName)
                             ElseIf curPictureBoxView = 3 Then
+                                PictureBox3.Image = PictureBox3.Image.Clone()
                                 PictureBox3.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
                                 PictureBox3.Refresh()
                                 PictureBox3.Image.Save(curFileName)
                             Else
+                                PictureBox1.Image = PictureBox1.Image.Clone()
                                 PictureBox1.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
                                 PictureBox1.Refresh()
                                 PictureBox1.Image.Save(curFileName)
@@ -1460,6 +1460,7 @@ Public Class Form1
                                     ' A checked box keeps its picture in BackgroundImage with the
                                     ' selection overlay in Image, so that is the image rotated and
                                     ' saved.
+                                    picBoxes(cursOrOnPB).BackgroundImage = picBoxes(cursOrOnPB).BackgroundImage.Clone()
                                     picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate90FlipX)
                                     picBoxes(cursOrOnPB).Refresh()
                                     picBoxes(cursOrOnPB).BackgroundImage.Save(picBoxesSavedFileName(cursOrOnPB))
@@ -1484,14 +1485,17 @@ Public Class Form1
                     If flagOfPictureModeNotVideo Then
                         If picViewMode = 0 Then
                             If curPictureBoxView = 2 Then
+                                PictureBox2.Image = PictureBox2.Image.Clone()
                                 PictureBox2.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
                                 PictureBox2.Refresh()
                                 PictureBox2.Image.Save(curFileName)
                             ElseIf curPictureBoxView = 3 Then
+                                PictureBox3.Image = PictureBox3.Image.Clone()
                                 PictureBox3.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
                                 PictureBox3.Refresh()
                                 PictureBox3.Image.Save(curFileName)
                             Else
+                                PictureBox1.Image = PictureBox1.Image.Clone()
                                 PictureBox1.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
                                 PictureBox1.Refresh()
                                 PictureBox1.Image.Save(curFileName)
@@ -1506,6 +1510,7 @@ Public Class Form1
 
                             For cursOrOnPB = 0 To countOfPicBoxsAt_X_dim * countOfPicBoxsAt_Y_dim - 1
                                 If picBoxesIsChecked(cursOrOnPB) And Not picBoxesSavedFileName(cursOrOnPB) = "" Then
+                                    picBoxes(cursOrOnPB).BackgroundImage = picBoxes(cursOrOnPB).BackgroundImage.Clone()
                                     picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate270FlipX)
                                     picBoxes(cursOrOnPB).Refresh()
                                     picBoxes(cursOrOnPB).BackgroundImage.Save(picBoxesSavedFileName(cursOrOnPB))
@@ -2361,7 +2366,7 @@ Public Class Form1
             lngRus = False
             Me.Text = "Fast Image/Video/Audio Sorter by sorter.author@mail.example v" + myVerNum
             Label1.Text = "Folder:"
-            Label4.Text = "Mode:"""
+            Label4.Text = "Mode:"
             Button2.Text = "(P)revios"
             Button3.Text = "(N)ext"
             Button4.Text = "(D)elete"
