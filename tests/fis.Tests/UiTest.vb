@@ -119,12 +119,13 @@ Public MustInherit Class UiTest
     End Sub
 
     ''' <summary>
-    ''' Picks a folder in the next folder dialog: selects it in the dialog's tree and presses OK.
+    ''' Picks a folder in the next folder dialog, as its tree does when a folder is chosen there,
+    ''' and presses OK.
     ''' </summary>
     Protected Shared Sub PickFolder(folder As String)
         Answer(Sub(dialog)
-                   Dim tree As TreeView = Find(Of TreeView)(dialog)
-                   tree.GetType().GetProperty("SelectedPath").SetValue(tree, folder)
+                   Dim owner As FolderBrowserDialog = dialog.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dialog)
+                   owner.SelectedPath = folder
                    Find(Of Button)(dialog, "OK").PerformClick()
                End Sub)
     End Sub

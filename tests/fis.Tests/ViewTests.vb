@@ -1,0 +1,163 @@
+Public Class ViewTests
+    Inherits UiTest
+
+    Private Shared Function Place(form As fis.Form1) As String
+        Return form.Label2.Text
+    End Function
+
+    <Fact>
+    Public Sub BrowseListsTheChosenFolderAndShowsItsFirstFile()
+        Pictures("c"c)
+        DeleteSetting(Global.fis.Globals.appName, Global.fis.Globals.secName, "ImageFolder")
+        Dim form = Start()
+        PickFolder(Dir)
+
+        form.Button1.PerformClick()
+
+        Assert.Equal(Dir, form.TextBox1.Text)
+        Assert.Equal("File: 1 from 3", Place(form))
+        Assert.Equal("Folder selected " & Dir, form.StatusL.Text)
+    End Sub
+
+    <Fact>
+    Public Sub PagesForwardBackWrapsAndJumps()
+        Pictures("l"c)
+        Setting("preCashingIsEnabled", "1")
+        Setting("SkipNSFiles", "0")
+        Dim form = Start()
+        Assert.NotNull(form.PictureBox2.Image)
+        Key(form, Keys.N)
+        Assert.Equal("File: 2 from 12", Place(form))
+        Key(form, Keys.P)
+        Key(form, Keys.PageUp)
+        Assert.Equal("File: 12 from 12", Place(form))
+        Key(form, Keys.Space)
+        Assert.Equal("File: 1 from 12", Place(form))
+        Raise(form.PictureBox1, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 0, 0, -120))
+        Click(form.PictureBox1)
+        Assert.Equal("File: 3 from 12", Place(form))
+        Click(form.PictureBox1, MouseButtons.Right)
+        Assert.Equal("File: 2 from 12", Place(form))
+        Key(form, Keys.E)
+        Assert.Equal("File: 12 from 12", Place(form))
+        Key(form, Keys.H)
+        Key(form, Keys.S)
+        Assert.Equal("File: 11 from 12", Place(form))
+        ' Past the end, +10 goes on from the front less one: 10 + 10 - 12 - 1 = 7.
+        Key(form, Keys.S)
+        Assert.Equal("File: 8 from 12", Place(form))
+        ' Below zero, -10 and -100 land on the last file.
+        Key(form, Keys.W)
+        Assert.Equal("File: 12 from 12", Place(form))
+        Key(form, Keys.H)
+        Key(form, Keys.Q)
+        Assert.Equal("File: 12 from 12", Place(form))
+        Key(form, Keys.X)
+        Assert.Equal("File: 12 from 12", Place(form))
+    End Sub
+
+    <Fact>
+    Public Sub AnUnreadableFileIsSkippedOrShownAsNotSupported()
+        Pictures("c"c)
+        Dim bad As String = Path.Combine(Dir, "x.jpg")
+        File.WriteAllText(bad, "not a picture")
+        Dim shown As New List(Of String)
+        Dim form = Start()
+        For i As Integer = 1 To 4
+            shown.Add(form.Label3.Text)
+            Key(form, Keys.N)
+        Next
+        Assert.DoesNotContain(shown, Function(t) t.Contains(bad))
+        form.Close()
+
+        Setting("SkipNSFiles", "0")
+        form = Start()
+        shown.Clear()
+        For i As Integer = 1 To 4
+            shown.Add(form.Label3.Text)
+            Key(form, Keys.N)
+        Next
+        Assert.Contains(shown, Function(t) t.Contains(bad))
+    End Sub
+
+    <Fact>
+    Public Sub RAndTTurnTheShownPictureAndSaveIt()
+        Dim file As String = Picture("a.jpg", 40, 30)
+        Setting("ImageFolder", Dir)
+        Dim form = Start()
+
+        Key(form, Keys.R)
+        Using img As Image = Image.FromFile(file)
+            Assert.Equal(New Size(30, 40), img.Size)
+        End Using
+        Key(form, Keys.T)
+        Using img As Image = Image.FromFile(file)
+            Assert.Equal(New Size(40, 30), img.Size)
+        End Using
+        Assert.Equal("File saved: " & file, form.StatusL.Text)
+    End Sub
+
+    <Fact>
+    Public Sub VCyclesTheSizeModes()
+        Pictures("a"c)
+        Dim form = Start()
+        Dim modes As New List(Of String)
+        For i As Integer = 1 To 5
+            Key(form, Keys.V)
+            modes.Add(form.ComboBox4.Text & form.PictureBox1.SizeMode.ToString())
+        Next
+        Assert.Equal({"AAutoSize", "CCenterImage", "NNormal", "SStretchImage", "ZZoom"}, modes)
+    End Sub
+
+    <Fact>
+    Public Sub VideoModeHandsTheFileToThePlayerAndItsKeysReachIt()
+        Pictures("b"c)
+        Dim form = Start()
+        form.RadioButton1.Checked = True
+        Pump()
+        Assert.Equal(Listing()(0), form.VideoBox1.URL)
+        Assert.Equal("playing", form.VideoBox1.PlayState)
+        Key(form, Keys.V)
+        Assert.Equal("paused", form.VideoBox1.PlayState)
+        Key(form, Keys.R)
+        Assert.Equal("playing", form.VideoBox1.PlayState)
+        Key(form, Keys.T)
+        Assert.Equal("stopped", form.VideoBox1.PlayState)
+        Key(form, Keys.F)
+        Assert.True(form.VideoBox1.fullScreen)
+        Key(form, Keys.N)
+        Assert.Equal(Listing()(1), form.VideoBox1.URL)
+        Key(form, Keys.Z)
+        Assert.True(form.RadioButtonPicVid.Checked)
+        Assert.False(form.VideoBox1.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub TheMaskAndTheRereadListTheFolderAnew()
+        Pictures("c"c)
+        Picture("m.png")
+        Dim form = Start()
+        Assert.Equal("File: 1 from 4", Place(form))
+
+        form.FileMaskText.Text = "*.png"
+        form.Button7.PerformClick()
+        Assert.Equal("File: 1 from 1", Place(form))
+        form.FileMaskText.Text = "*.jpg"
+        Raise(form.FileMaskText, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+        Assert.Equal("File: 1 from 3", Place(form))
+
+        Picture("d.jpg")
+        form.butI.PerformClick()
+        Assert.Equal("File: 1 from 4", Place(form))
+    End Sub
+
+    <Fact>
+    Public Sub TheLanguageSwitchRelabelsTheWindow()
+        Dim form = Start()
+        Click(form.RuEn)
+        Assert.Equal("Обзор..", form.Button1.Text)
+        Assert.Equal("EN", form.RuEn.Text)
+        Click(form.RuEn)
+        Assert.Equal("Browse..", form.Button1.Text)
+    End Sub
+End Class
