@@ -831,12 +831,12 @@ Public Class Form1
         End If
     End Sub
     ''' <summary>
-    ''' The box's ImageLocation is set before the check so the box starts loading the file. Decoding
-    ''' through a stream decides whether the file counts as supported.
+    ''' Decoding through a stream decides whether the file counts as supported; only then does the
+    ''' box load it (the boxes load at once, since Mono's background loading refuses a second file
+    ''' while the first is still loading).
     ''' </summary>
     Private Function FindImageWhatSupported(ByVal readMode, ByVal curPictureBox) As Boolean
 
-        curPictureBox.ImageLocation = curFileName
         Dim streamForRead2 As System.IO.FileStream = Nothing
         Dim flagFindImageWhatSupported = False
         Dim image1 As Image = Nothing
@@ -844,6 +844,7 @@ Public Class Form1
             My.Application.Log.WriteEntry(" readFromFileStream: " + curFileName + " in img")
             streamForRead2 = New System.IO.FileStream(curFileName, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.Read)
             image1 = Image.FromStream(streamForRead2)
+            curPictureBox.ImageLocation = curFileName
             ' The failure counter counts consecutive failures only, so any readable file resets
             ' it.
             countOfSkipedUnsupportedFiles = 0
@@ -1909,7 +1910,7 @@ Public Class Form1
             Else
                 Try
                     For i = 0 To historyCountOfActions - 1
-                        AddFILEIOActionInArrayForThread(historyTargetFileName(i), "1", historyFromFileName(0), curFileNumber, True)
+                        AddFILEIOActionInArrayForThread(historyTargetFileName(i), "1", historyFromFileName(i), curFileNumber, True)
                     Next i
                     If historyCountOfActions = 1 Then
                         If lngRus Then
@@ -2236,7 +2237,7 @@ Public Class Form1
 
                         End If
                     Case 1 '= Overwrite
-                        newExistFlag = 2 'Remove
+                        newExistFlag = 2 'Overwrite
                     Case 2
                         newExistFlag = 3 'Rename
                     Case 3
@@ -2251,7 +2252,7 @@ Public Class Form1
                 End Select
                 ' The choice is remembered for "repeat for all" and is saved at exit.
                 lastExistAction = newExistFlag
-                If (newExistFlag = 2) Or (newExistFlag = 5) Then
+                If newExistFlag = 5 Then
                     AddFILEIOActionInArrayForThread(curFileNameSource, "1", , curFileNumberHere, , countTiSkipedDimItems)
                     ' A duplicate deletes the source, and setting the code to 1 then stops a move
                     ' or copy from also being queued.

@@ -10,6 +10,17 @@ Namespace My
             Me.ShutDownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
         End Sub
 
+        ' My.Application is one object a thread, each with its own log file writer, and Mono's
+        ' writer cannot open a file that another one holds: the file-action and pre-loading threads
+        ' write through the log of the first.
+        Private Shared ReadOnly sharedLog As New Global.Microsoft.VisualBasic.Logging.Log
+
+        Public Shadows ReadOnly Property Log As Global.Microsoft.VisualBasic.Logging.Log
+            Get
+                Return sharedLog
+            End Get
+        End Property
+
         <Global.System.Diagnostics.DebuggerStepThroughAttribute()> _
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.fis.Form1
