@@ -53,12 +53,15 @@ Public Class StartTests
         Global.fis.Globals.moveOnKey(10) = zero
         form.ComboBox1.SelectedIndex = 1
         Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Key(form, Keys.F2)
         form.Close()
+        Global.fis.My.MyProject.Forms.Form2.Close()
         Global.fis.Globals.moveOnKey(10) = ""
 
         form = Start()
 
         Assert.Equal("Файлы с 2 по 7 из 4", form.Label2.Text)
         Assert.Equal(zero, Global.fis.Globals.moveOnKey(10))
+        WaitFor(Function() Global.fis.My.MyProject.Forms.Form2.Visible, "the table open at exit opens again")
     End Sub
 End Class
