@@ -252,4 +252,28 @@ Public Class SendTests
         Assert.Contains(Path.GetFileName(c), Names(two))
         Assert.False(File.Exists(c))
     End Sub
+
+    <Fact>
+    Public Sub TheFileActionQueueGoesOnPastItsLastRowFromTheFirst()
+        For i As Integer = 1 To 96
+            Picture(i & ".png", 2, 2)
+        Next
+        Setting("ImageFolder", Dir)
+        Dim one As String = Target("one", 1)
+        Setting("CopyMode", "1")
+        Setting("flagToExcludeCopyedFiles", "0")
+        Setting("overWriteMode", "1")
+        Dim form = Start()
+        form.ComboBox1.SelectedIndex = 4
+        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+
+        ' 105 sends of the 96 boxes queue 10080 copies, more than the queue's 10000 rows.
+        For round As Integer = 1 To 105
+            If round = 105 Then Directory.Delete(one, True) : Directory.CreateDirectory(one)
+            Key(form, Keys.A Or Keys.Control)
+            Key(form, Keys.D1)
+        Next
+
+        Assert.Equal(96, Directory.GetFiles(one).Length)
+    End Sub
 End Class
