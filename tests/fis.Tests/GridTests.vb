@@ -5,16 +5,10 @@ Public Class GridTests
         Return CType(form.Panel2.Controls("P" & index), PictureBox)
     End Function
 
-    Private Shared Function Grid3x2(form As fis.Form1) As fis.Form1
-        form.ComboBox1.SelectedIndex = 1
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
-        Return form
-    End Function
-
     <Fact>
     Public Sub PagesChecksAndOpensABoxInSingleView()
         Pictures("h"c)
-        Dim form = Grid3x2(Start())
+        Dim form = Grid(Start(), 1)
         Assert.Equal("Files 1-6 from 8", form.Label2.Text)
         Assert.Equal(Listing()(5), Box(form, 5).ImageLocation)
 
@@ -40,7 +34,7 @@ Public Class GridTests
     <Fact>
     Public Sub DeleteRemovesTheCheckedBoxesAndTheListClosesUpWhileCtrlDDeletesThePage()
         Pictures("h"c)
-        Dim form = Grid3x2(Start())
+        Dim form = Grid(Start(), 1)
         Dim checkedFiles = {Box(form, 1).ImageLocation, Box(form, 4).ImageLocation}
         Click(Box(form, 1))
         Click(Box(form, 4))
@@ -60,7 +54,7 @@ Public Class GridTests
         Dim target As String = Path.Combine(Dir, "one")
         Directory.CreateDirectory(target)
         Setting("MoveOn1", target)
-        Dim form = Grid3x2(Start())
+        Dim form = Grid(Start(), 1)
         Dim checkedFiles = {Box(form, 0).ImageLocation, Box(form, 2).ImageLocation}
         Click(Box(form, 0))
         Click(Box(form, 2))
@@ -77,7 +71,7 @@ Public Class GridTests
     <Fact>
     Public Sub ShiftHeldWhileThePointerEntersBoxesChecksThem()
         Pictures("h"c)
-        Dim form = Grid3x2(Start())
+        Dim form = Grid(Start(), 1)
         Raise(Box(form, 3), "OnMouseEnter", EventArgs.Empty)
         Assert.Equal("", form.StatusL.Text)
 

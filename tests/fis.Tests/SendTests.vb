@@ -167,8 +167,7 @@ Public Class SendTests
         Next
         Setting("ImageFolder", Dir)
         Dim form = Start()
-        form.ComboBox1.SelectedIndex = 1
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Grid(form, 1)
         Key(form, Keys.A Or Keys.Control)
         Dim dialogs As Integer = 0
         Answer(Sub(dialog)
@@ -210,8 +209,7 @@ Public Class SendTests
         Dim one As String = Target("one", 1)
         Setting("CopyMode", "1")
         Dim form = Start()
-        form.ComboBox1.SelectedIndex = 1
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Grid(form, 1)
         Dim boxes = Enumerable.Range(0, 6).Select(Function(i) CType(form.Panel2.Controls("P" & i), PictureBox)).ToArray()
         Click(boxes(0))
         Click(boxes(1))
@@ -242,8 +240,7 @@ Public Class SendTests
         Assert.Contains(Path.GetFileName(b), Names(two))
         Assert.True(File.Exists(b))
 
-        form.ComboBox1.SelectedIndex = 1
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Grid(form, 1)
         Dim box = CType(form.Panel2.Controls("P0"), PictureBox)
         Dim c As String = box.ImageLocation
         Click(box)
@@ -264,8 +261,7 @@ Public Class SendTests
         Setting("flagToExcludeCopyedFiles", "0")
         Setting("overWriteMode", "1")
         Dim form = Start()
-        form.ComboBox1.SelectedIndex = 4
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Grid(form, 4)
 
         ' 105 sends of the 96 boxes queue 10080 copies, more than the queue's 10000 rows.
         For round As Integer = 1 To 105

@@ -51,8 +51,7 @@ Public Class StartTests
         Key(form, Keys.N)
         Click(form.RuEn)
         Global.fis.Globals.moveOnKey(10) = zero
-        form.ComboBox1.SelectedIndex = 1
-        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Grid(form, 1)
         Key(form, Keys.F2)
         form.Close()
         Global.fis.My.MyProject.Forms.Form2.Close()

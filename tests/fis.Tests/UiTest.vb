@@ -69,6 +69,15 @@ Public MustInherit Class UiTest
         Return form
     End Function
 
+    ''' <summary>
+    ''' Picks a grid preset in the first combo box (1 is 3x2, 4 is 12x8), as a user does.
+    ''' </summary>
+    Protected Shared Function Grid(form As fis.Form1, preset As Integer) As fis.Form1
+        form.ComboBox1.SelectedIndex = preset
+        Raise(form.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
+        Return form
+    End Function
+
     Protected Shared Sub Pump()
         For i As Integer = 1 To 5
             Application.DoEvents()
