@@ -95,6 +95,14 @@ Public Class ViewTests
             Assert.Equal(New Size(40, 30), img.Size)
         End Using
         Assert.Equal("File saved: " & file, form.StatusL.Text)
+
+        Dim box = CType(Grid(form, 1).Panel2.Controls("P0"), PictureBox)
+        WaitFor(Function() box.Image IsNot Nothing AndAlso box.Image.Width = 40, "the box shows the picture")
+        Click(box)
+        Key(form, Keys.R)
+        Using img As Image = Image.FromFile(file)
+            Assert.Equal(New Size(30, 40), img.Size)
+        End Using
     End Sub
 
     <Fact>
