@@ -26,7 +26,7 @@ Public Class StartTests
         Dim chosen As String = Listing()(1)
         Dim exe As String = GetType(fis.Form1).Assembly.Location
         Using program As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & chosen) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim window As String = Run("timeout", "30 xdotool search --sync --name Sorter").Trim()
+            Dim window As String = Run("timeout", "30 xdotool search --sync --name v" & Global.fis.Globals.myVerNum).Trim().Split(ControlChars.Lf)(0)
             Run("xdotool", "windowfocus --sync " & window)
             Run("xdotool", "key Escape")
             Assert.True(program.WaitForExit(20000), "the program ends on Esc")
