@@ -42,15 +42,6 @@ Public Class AxWindowsMediaPlayer
         End Set
     End Property
 
-    ''' <summary>
-    ''' What the player does now: playing, paused or stopped.
-    ''' </summary>
-    Public ReadOnly Property PlayState As String
-        Get
-            Return stateText
-        End Get
-    End Property
-
     Private Sub SetState(value As String)
         stateText = value
         Invalidate()
@@ -84,7 +75,7 @@ Public Class AxWindowsMediaPlayer
         End Sub
 
         Public Sub pause()
-            If player.PlayState = "playing" Then player.SetState("paused")
+            If player.stateText = "playing" Then player.SetState("paused")
         End Sub
 
         Public Sub [stop]()

@@ -117,6 +117,13 @@ Public Class ViewTests
         Assert.Equal({"AAutoSize", "CCenterImage", "NNormal", "SStretchImage", "ZZoom"}, modes)
     End Sub
 
+    ''' <summary>
+    ''' What the player stand-in paints as its state: playing, paused or stopped.
+    ''' </summary>
+    Private Shared Function PlayerState(form As fis.Form1) As String
+        Return form.VideoBox1.GetType().GetField("stateText", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(form.VideoBox1)
+    End Function
+
     <Fact>
     Public Sub VideoModeHandsTheFileToThePlayerAndItsKeysReachIt()
         Pictures("b"c)
@@ -124,13 +131,13 @@ Public Class ViewTests
         form.RadioButton1.Checked = True
         Pump()
         Assert.Equal(Listing()(0), form.VideoBox1.URL)
-        Assert.Equal("playing", form.VideoBox1.PlayState)
+        Assert.Equal("playing", PlayerState(form))
         Key(form, Keys.V)
-        Assert.Equal("paused", form.VideoBox1.PlayState)
+        Assert.Equal("paused", PlayerState(form))
         Key(form, Keys.R)
-        Assert.Equal("playing", form.VideoBox1.PlayState)
+        Assert.Equal("playing", PlayerState(form))
         Key(form, Keys.T)
-        Assert.Equal("stopped", form.VideoBox1.PlayState)
+        Assert.Equal("stopped", PlayerState(form))
         Key(form, Keys.F)
         Assert.True(form.VideoBox1.fullScreen)
         Key(form, Keys.N)
