@@ -1,10 +1,6 @@
 Public Class GridTests
     Inherits UiTest
 
-    Private Shared Function Box(form As fis.Form1, index As Integer) As PictureBox
-        Return CType(form.Panel2.Controls("P" & index), PictureBox)
-    End Function
-
     <Fact>
     Public Sub PagesChecksAndOpensABoxInSingleView()
         Pictures("h"c)

@@ -210,7 +210,7 @@ Public Class SendTests
         Setting("CopyMode", "1")
         Dim form = Start()
         Grid(form, 1)
-        Dim boxes = Enumerable.Range(0, 6).Select(Function(i) CType(form.Panel2.Controls("P" & i), PictureBox)).ToArray()
+        Dim boxes = Enumerable.Range(0, 6).Select(Function(i) Box(form, i)).ToArray()
         Click(boxes(0))
         Click(boxes(1))
         Key(form, Keys.D1)
@@ -241,9 +241,9 @@ Public Class SendTests
         Assert.True(File.Exists(b))
 
         Grid(form, 1)
-        Dim box = CType(form.Panel2.Controls("P0"), PictureBox)
-        Dim c As String = box.ImageLocation
-        Click(box)
+        Dim firstBox = Box(form, 0)
+        Dim c As String = firstBox.ImageLocation
+        Click(firstBox)
         PickFolder(two)
         Key(form, Keys.M Or Keys.Control)
         Assert.Contains(Path.GetFileName(c), Names(two))

@@ -78,6 +78,13 @@ Public MustInherit Class UiTest
         Return form
     End Function
 
+    ''' <summary>
+    ''' Grid box N, by the "P" + N name the form gives it.
+    ''' </summary>
+    Protected Shared Function Box(form As fis.Form1, index As Integer) As PictureBox
+        Return CType(form.Panel2.Controls("P" & index), PictureBox)
+    End Function
+
     Protected Shared Sub Pump()
         For i As Integer = 1 To 5
             Application.DoEvents()

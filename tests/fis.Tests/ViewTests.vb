@@ -96,9 +96,9 @@ Public Class ViewTests
         End Using
         Assert.Equal("File saved: " & file, form.StatusL.Text)
 
-        Dim box = CType(Grid(form, 1).Panel2.Controls("P0"), PictureBox)
-        WaitFor(Function() box.Image IsNot Nothing AndAlso box.Image.Width = 40, "the box shows the picture")
-        Click(box)
+        Dim firstBox = Box(Grid(form, 1), 0)
+        WaitFor(Function() firstBox.Image IsNot Nothing AndAlso firstBox.Image.Width = 40, "the box shows the picture")
+        Click(firstBox)
         Key(form, Keys.R)
         Using img As Image = Image.FromFile(file)
             Assert.Equal(New Size(30, 40), img.Size)
