@@ -1052,8 +1052,7 @@ Public Class Form1
             ComboBox1.Visible = True
             ComboBox2.Visible = True
             ComboBox3.Visible = True
-            Panel2.BringToFront()
-            Panel3.SendToBack()
+            PicViewModeCh(True)
             Panel2.Visible = True
         Else
             PictureBox1.SendToBack()
@@ -1433,17 +1432,17 @@ Public Class Form1
                                 ' Mono's libgdiplus frees a drawn 24-bit picture twice when it is
                                 ' turned; a copy turns safely and keeps the format for saving.
                                 PictureBox2.Image = PictureBox2.Image.Clone()
-                                PictureBox2.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
+                                PictureBox2.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
                                 PictureBox2.Refresh()
                                 PictureBox2.Image.Save(curFileName)
                             ElseIf curPictureBoxView = 3 Then
                                 PictureBox3.Image = PictureBox3.Image.Clone()
-                                PictureBox3.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
+                                PictureBox3.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
                                 PictureBox3.Refresh()
                                 PictureBox3.Image.Save(curFileName)
                             Else
                                 PictureBox1.Image = PictureBox1.Image.Clone()
-                                PictureBox1.Image.RotateFlip(RotateFlipType.Rotate90FlipX)
+                                PictureBox1.Image.RotateFlip(RotateFlipType.Rotate90FlipNone)
                                 PictureBox1.Refresh()
                                 PictureBox1.Image.Save(curFileName)
                             End If
@@ -1462,7 +1461,7 @@ Public Class Form1
                                     ' selection overlay in Image, so that is the image rotated and
                                     ' saved.
                                     picBoxes(cursOrOnPB).BackgroundImage = picBoxes(cursOrOnPB).BackgroundImage.Clone()
-                                    picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate90FlipX)
+                                    picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate90FlipNone)
                                     picBoxes(cursOrOnPB).Refresh()
                                     picBoxes(cursOrOnPB).BackgroundImage.Save(picBoxesSavedFileName(cursOrOnPB))
 
@@ -1487,17 +1486,17 @@ Public Class Form1
                         If picViewMode = 0 Then
                             If curPictureBoxView = 2 Then
                                 PictureBox2.Image = PictureBox2.Image.Clone()
-                                PictureBox2.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
+                                PictureBox2.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
                                 PictureBox2.Refresh()
                                 PictureBox2.Image.Save(curFileName)
                             ElseIf curPictureBoxView = 3 Then
                                 PictureBox3.Image = PictureBox3.Image.Clone()
-                                PictureBox3.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
+                                PictureBox3.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
                                 PictureBox3.Refresh()
                                 PictureBox3.Image.Save(curFileName)
                             Else
                                 PictureBox1.Image = PictureBox1.Image.Clone()
-                                PictureBox1.Image.RotateFlip(RotateFlipType.Rotate270FlipX)
+                                PictureBox1.Image.RotateFlip(RotateFlipType.Rotate270FlipNone)
                                 PictureBox1.Refresh()
                                 PictureBox1.Image.Save(curFileName)
                             End If
@@ -1512,7 +1511,7 @@ Public Class Form1
                             For cursOrOnPB = 0 To countOfPicBoxsAt_X_dim * countOfPicBoxsAt_Y_dim - 1
                                 If picBoxesIsChecked(cursOrOnPB) And Not picBoxesSavedFileName(cursOrOnPB) = "" Then
                                     picBoxes(cursOrOnPB).BackgroundImage = picBoxes(cursOrOnPB).BackgroundImage.Clone()
-                                    picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate270FlipX)
+                                    picBoxes(cursOrOnPB).BackgroundImage.RotateFlip(RotateFlipType.Rotate270FlipNone)
                                     picBoxes(cursOrOnPB).Refresh()
                                     picBoxes(cursOrOnPB).BackgroundImage.Save(picBoxesSavedFileName(cursOrOnPB))
 
@@ -1632,11 +1631,14 @@ Public Class Form1
 
             Case Keys.Z
 
-                ' Setting Checked raises the radio buttons' CheckedChanged handlers, which repeat
-                ' the mode switch and reload.
+                ' Checking the new mode's button unchecks the other one. Both CheckedChanged
+                ' handlers run, the checked button's last, and repeat the mode switch and reload.
                 flagOfPictureModeNotVideo = Not flagOfPictureModeNotVideo
-                RadioButtonPicVid.Checked = flagOfPictureModeNotVideo
-                RadioButton1.Checked = Not flagOfPictureModeNotVideo
+                If flagOfPictureModeNotVideo Then
+                    RadioButtonPicVid.Checked = True
+                Else
+                    RadioButton1.Checked = True
+                End If
                 gopictureModeNotVideo()
                 ReadFileOrReState(99)
 

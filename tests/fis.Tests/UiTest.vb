@@ -28,8 +28,8 @@ Public MustInherit Class UiTest
     End Sub
 
     ''' <summary>
-    ''' Writes a picture of the given size into the test folder (or a path under it) and returns
-    ''' its full path. The extension picks the format.
+    ''' Writes a picture of the given size, with a red mark in its top-left corner, into the test
+    ''' folder (or a path under it) and returns its full path. The extension picks the format.
     ''' </summary>
     Protected Function Picture(name As String, Optional width As Integer = 40, Optional height As Integer = 30) As String
         Dim file As String = Path.Combine(Dir, name)
@@ -37,6 +37,7 @@ Public MustInherit Class UiTest
         Using bmp As New Bitmap(width, height)
             Using g As Graphics = Graphics.FromImage(bmp)
                 g.Clear(Color.FromArgb(name.Length * 20 Mod 256, width Mod 256, 90))
+                g.FillRectangle(Brushes.Red, 0, 0, width \ 4, height \ 4)
             End Using
             bmp.Save(file, If(name.EndsWith(".png"), ImageFormat.Png, ImageFormat.Jpeg))
         End Using

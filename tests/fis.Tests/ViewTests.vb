@@ -80,29 +80,40 @@ Public Class ViewTests
         Assert.Contains(shown, Function(t) t.Contains(bad))
     End Sub
 
+    ''' <summary>
+    ''' Whether a 40x30 picture file is now 30x40 with its top-left mark at the top right, where a
+    ''' quarter turn clockwise puts it.
+    ''' </summary>
+    Private Shared Function TurnedClockwise(file As String) As Boolean
+        Using img As New Bitmap(file)
+            Return img.Size = New Size(30, 40) AndAlso img.GetPixel(29, 0).ToArgb() = Color.Red.ToArgb() AndAlso img.GetPixel(0, 0).ToArgb() <> Color.Red.ToArgb()
+        End Using
+    End Function
+
+    Private Shared Function Pixels(file As String) As Integer()
+        Using img As New Bitmap(file)
+            Return (From y In Enumerable.Range(0, img.Height) From x In Enumerable.Range(0, img.Width) Select img.GetPixel(x, y).ToArgb()).ToArray()
+        End Using
+    End Function
+
     <Fact>
-    Public Sub RAndTTurnTheShownPictureAndSaveIt()
-        Dim file As String = Picture("a.jpg", 40, 30)
+    Public Sub RAndTTurnTheShownPictureAQuarterAndSaveIt()
+        Dim file As String = Picture("a.png", 40, 30)
+        Dim original = Pixels(file)
         Setting("ImageFolder", Dir)
         Dim form = Start()
 
         Key(form, Keys.R)
-        Using img As Image = Image.FromFile(file)
-            Assert.Equal(New Size(30, 40), img.Size)
-        End Using
+        Assert.True(TurnedClockwise(file), "R turns the picture a quarter clockwise")
         Key(form, Keys.T)
-        Using img As Image = Image.FromFile(file)
-            Assert.Equal(New Size(40, 30), img.Size)
-        End Using
+        Assert.Equal(original, Pixels(file))
         Assert.Equal("File saved: " & file, form.StatusL.Text)
 
         Dim firstBox = Box(Grid(form, 1), 0)
         WaitFor(Function() firstBox.Image IsNot Nothing AndAlso firstBox.Image.Width = 40, "the box shows the picture")
         Click(firstBox)
         Key(form, Keys.R)
-        Using img As Image = Image.FromFile(file)
-            Assert.Equal(New Size(30, 40), img.Size)
-        End Using
+        Assert.True(TurnedClockwise(file), "R turns the checked box's picture a quarter clockwise")
     End Sub
 
     <Fact>
@@ -128,8 +139,8 @@ Public Class ViewTests
     Public Sub VideoModeHandsTheFileToThePlayerAndItsKeysReachIt()
         Pictures("b"c)
         Dim form = Start()
-        form.RadioButton1.Checked = True
-        Pump()
+        Key(form, Keys.Z)
+        Assert.True(form.RadioButton1.Checked)
         Assert.Equal(Listing()(0), form.VideoBox1.URL)
         Assert.Equal("playing", PlayerState(form))
         Key(form, Keys.V)
@@ -145,6 +156,13 @@ Public Class ViewTests
         Key(form, Keys.Z)
         Assert.True(form.RadioButtonPicVid.Checked)
         Assert.False(form.VideoBox1.Visible)
+        Assert.True(form.Controls.GetChildIndex(form.Panel3) < form.Controls.GetChildIndex(form.Panel2), "the single view is in front of the grid")
+        Dim shown = CType(form.Panel3.Controls(0), PictureBox)
+        Assert.Equal(Listing()(1), shown.ImageLocation)
+        Assert.NotNull(shown.Image)
+        Key(form, Keys.Z)
+        Assert.True(form.RadioButton1.Checked)
+        Assert.True(form.VideoBox1.Visible)
     End Sub
 
     <Fact>
