@@ -485,6 +485,7 @@ Public Class Form1
                         ' picNumberHere.
                         If picNumberHere = numberOfPictureOfLastRead Then
                             picBoxes(cursOrOnPB).ImageLocation = ""
+                            picBoxes(cursOrOnPB).Image = Nothing
                             picBoxesSavedFileName(cursOrOnPB) = ""
                             picBoxesSavedNumber(cursOrOnPB) = 0
                         Else
@@ -1383,7 +1384,10 @@ Public Class Form1
 
                 StatusL.BackColor = coloOld
             Case Keys.D, Keys.Delete
-                ReadFileOrReState(3)
+                ' Ctrl+D in the grid is left to the Ctrl block below.
+                If Not (e.KeyCode = Keys.D And e.Modifiers = Keys.Control And flagOfPictureModeNotVideo And Not picViewMode = 0) Then
+                    ReadFileOrReState(3)
+                End If
             Case Keys.V
                 Try
                     If flagOfPictureModeNotVideo Then

@@ -28,7 +28,7 @@ Public Class GridTests
     End Sub
 
     <Fact>
-    Public Sub DeleteRemovesTheCheckedBoxesAndTheListClosesUpWhileCtrlDDeletesThePage()
+    Public Sub DeleteRemovesTheCheckedBoxesAndTheListClosesUpWhileCtrlDDeletesTheUncheckedOnes()
         Pictures("h"c)
         Dim form = Grid(Start(), 1)
         Dim checkedFiles = {Box(form, 1).ImageLocation, Box(form, 4).ImageLocation}
@@ -39,9 +39,12 @@ Public Class GridTests
 
         Assert.False(checkedFiles.Any(AddressOf File.Exists))
         Assert.Equal("Files 1-6 from 6", form.Label2.Text)
-        Assert.Equal(Listing(), Enumerable.Range(0, 6).Select(Function(i) Box(form, i).ImageLocation).ToArray())
+        Dim page = Enumerable.Range(0, 6).Select(Function(i) Box(form, i).ImageLocation).ToArray()
+        Assert.Equal(Listing(), page)
+        Click(Box(form, 0))
+        Click(Box(form, 3))
         Key(form, Keys.D Or Keys.Control)
-        Assert.Empty(Listing())
+        Assert.Equal({page(0), page(3)}, Listing())
     End Sub
 
     <Fact>
@@ -51,13 +54,16 @@ Public Class GridTests
         Directory.CreateDirectory(target)
         Setting("MoveOn1", target)
         Dim form = Grid(Start(), 1)
-        Dim checkedFiles = {Box(form, 0).ImageLocation, Box(form, 2).ImageLocation}
-        Click(Box(form, 0))
-        Click(Box(form, 2))
+        Dim checkedFiles = Enumerable.Range(0, 4).Select(Function(i) Box(form, i).ImageLocation).ToArray()
+        For i As Integer = 0 To 3
+            Click(Box(form, i))
+        Next
 
         Key(form, Keys.D1)
         Assert.Equal(checkedFiles.Select(AddressOf Path.GetFileName).OrderBy(Function(n) n), Directory.GetFiles(target).Select(AddressOf Path.GetFileName).OrderBy(Function(n) n))
-        Assert.Equal("Files 1-6 from 6", form.Label2.Text)
+        Assert.Equal("Files 1-6 from 4", form.Label2.Text)
+        Assert.Null(Box(form, 4).Image)
+        Assert.Null(Box(form, 5).Image)
 
         Hold(form, "ctrl", Sub() Key(form, Keys.D1))
         Assert.Equal(8, Directory.GetFiles(target).Length)
