@@ -69,6 +69,7 @@ Public Class Form3
             Button6.Text = Button4.Text
         End If
 
+        CheckBox1.Checked = repeatForAllMatches
         PictureBox1.ImageLocation = nowSource
         PictureBox2.ImageLocation = nowDest
         Dim myExistFile As System.IO.FileInfo
@@ -158,6 +159,15 @@ Public Class Form3
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         nowDest = TextBox1.Text
+    End Sub
+
+    Private Sub TextBox1_Enter(sender As Object, e As EventArgs) Handles TextBox1.Enter
+        ' Key preview is off while the name is edited, so typed letters are not taken as answers.
+        Me.KeyPreview = False
+    End Sub
+
+    Private Sub TextBox1_Leave(sender As Object, e As EventArgs) Handles TextBox1.Leave
+        Me.KeyPreview = True
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged

@@ -134,12 +134,18 @@ Public Class SendTests
         SendIntoClash(form, one, False)
         Assert.Equal({"s.jpg", "s0.jpg"}, Names(one))
 
+        ' The name is typed over the suggested one, then focus leaves the box and F6 renames.
         Answer(Sub(dialog)
-                   CType(dialog, fis.Form3).TextBox1.Text = Path.Combine(one, "typed.jpg")
-                   Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.N))
+                   Dim box = CType(dialog, fis.Form3).TextBox1
+                   box.Focus()
+                   box.Select(box.Text.LastIndexOf("\") + 1, box.Text.Length)
+                   Keyboard(dialog, "type kid.jpg")
+                   WaitFor(Function() box.Text.EndsWith("\kid.jpg"), "the name is typed into the box")
+                   CType(dialog, fis.Form3).Button3.Focus()
+                   Keyboard(dialog, "key F6")
                End Sub)
         SendIntoClash(form, one, False)
-        Assert.Equal({"s.jpg", "typed.jpg"}, Names(one))
+        Assert.Equal({"kid.jpg", "s.jpg"}, Names(one))
 
         Answer(Answered(Keys.D))
         SendIntoClash(form, one, False)
@@ -180,6 +186,18 @@ Public Class SendTests
 
         Assert.Equal(1, dialogs)
         Assert.Equal({"a.jpg", "a0.jpg", "b.jpg", "b0.jpg"}, Names(one))
+
+        ' The next send asks again, and the box says so.
+        File.Copy(Picture("c.jpg"), Path.Combine(one, "c.jpg"))
+        form.butI.PerformClick()
+        Key(form, Keys.A Or Keys.Control)
+        Dim ticked As Boolean = True
+        Answer(Sub(dialog)
+                   ticked = CType(dialog, fis.Form3).CheckBox1.Checked
+                   Raise(dialog, "OnKeyDown", New KeyEventArgs(Keys.C))
+               End Sub)
+        Key(form, Keys.D1)
+        Assert.False(ticked)
     End Sub
 
     <Fact>

@@ -157,12 +157,21 @@ Public MustInherit Class UiTest
     End Function
 
     ''' <summary>
+    ''' Works the keyboard (xdotool's words: type TEXT, key NAME, keydown NAME) with the form
+    ''' focused, as a user does.
+    ''' </summary>
+    Protected Shared Sub Keyboard(form As Form, keys As String)
+        Xdotool("windowfocus --sync " & form.Handle.ToInt64())
+        Xdotool(keys)
+        Pump()
+    End Sub
+
+    ''' <summary>
     ''' Holds a modifier key (xdotool's name: ctrl, shift) on the keyboard while the action runs,
     ''' with the form focused, as a user does.
     ''' </summary>
     Protected Shared Sub Hold(form As Form, modifier As String, action As Action)
-        Xdotool("windowfocus --sync " & form.Handle.ToInt64())
-        Xdotool("keydown " & modifier)
+        Keyboard(form, "keydown " & modifier)
         Try
             WaitFor(Function() Control.ModifierKeys <> Keys.None, modifier & " is held")
             action()
