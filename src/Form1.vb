@@ -2079,7 +2079,9 @@ Public Class Form1
                             ' only error dialogs are shown. Otherwise the file is removed
                             ' directly.
                             If flagDeleteToRecycle Then
-                                My.Computer.FileSystem.DeleteFile(curFileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                                ' Mono's My.Computer.FileSystem.DeleteFile with these options
+                                ' calls its folder delete; the shared one it hands on to works.
+                                FileIO.FileSystem.DeleteFile(curFileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
                             Else
                                 My.Computer.FileSystem.DeleteFile(curFileName)
                             End If

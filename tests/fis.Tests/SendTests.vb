@@ -42,7 +42,7 @@ Public Class SendTests
     End Function
 
     <Fact>
-    Public Sub DeleteRemovesTheFileFromDiskAndListInlineOrInTheBackground()
+    Public Sub DeleteRemovesTheFileFromDiskAndListInlineOrInTheBackgroundToTheRecycleBin()
         Pictures("c"c)
         Dim form = Start()
         Dim first As String = Listing()(0)
@@ -52,6 +52,7 @@ Public Class SendTests
         form.Close()
 
         Setting("useThreadsForActions", "1")
+        Setting("flagDeleteToRecycle", "1")
         form = Start()
         Dim second As String = Listing()(0)
         form.Button4.PerformClick()
