@@ -1,5 +1,7 @@
 Public Class Form3
     Private Sub Form3_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        ' In the name box only the F keys and Esc answer; letters, digits and Del edit the name.
+        If TextBox1.Focused AndAlso e.KeyCode <> Keys.Escape AndAlso (e.KeyCode < Keys.F1 OrElse e.KeyCode > Keys.F24) Then Exit Sub
         keybUse(e)
     End Sub
 
@@ -70,6 +72,8 @@ Public Class Form3
         End If
 
         CheckBox1.Checked = repeatForAllMatches
+        ' The same form opens for each clash: its keys answer it, not the name box of the last one.
+        Me.ActiveControl = Button1
         PictureBox1.ImageLocation = nowSource
         PictureBox2.ImageLocation = nowDest
         Dim myExistFile As System.IO.FileInfo
@@ -159,15 +163,6 @@ Public Class Form3
 
     Private Sub TextBox1_TextChanged(sender As Object, e As EventArgs) Handles TextBox1.TextChanged
         nowDest = TextBox1.Text
-    End Sub
-
-    Private Sub TextBox1_Enter(sender As Object, e As EventArgs) Handles TextBox1.Enter
-        ' Key preview is off while the name is edited, so typed letters are not taken as answers.
-        Me.KeyPreview = False
-    End Sub
-
-    Private Sub TextBox1_Leave(sender As Object, e As EventArgs) Handles TextBox1.Leave
-        Me.KeyPreview = True
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(sender As Object, e As EventArgs) Handles CheckBox1.CheckedChanged

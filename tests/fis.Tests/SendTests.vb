@@ -41,6 +41,20 @@ Public Class SendTests
         Return Sub(dialog) Raise(dialog, "OnKeyDown", New KeyEventArgs(key))
     End Function
 
+    ''' <summary>
+    ''' Works the dialog's keyboard as a user does. A dialog that the keys leave unanswered is
+    ''' closed after a while, so that the test fails on its files instead of waiting in it.
+    ''' </summary>
+    Private Shared Sub KeyboardAnswers(dialog As Form, keys As String)
+        dialog.DialogResult = DialogResult.None
+        Keyboard(dialog, keys)
+        Dim until As Date = Date.Now.AddSeconds(5)
+        Do While dialog.DialogResult = DialogResult.None AndAlso Date.Now < until
+            Pump()
+        Loop
+        If dialog.DialogResult = DialogResult.None Then dialog.Close()
+    End Sub
+
     <Fact>
     Public Sub DeleteRemovesTheFileFromDiskAndListInlineOrInTheBackgroundToTheRecycleBin()
         Pictures("c"c)
@@ -135,20 +149,20 @@ Public Class SendTests
         SendIntoClash(form, one, False)
         Assert.Equal({"s.jpg", "s0.jpg"}, Names(one))
 
-        ' The name is typed over the suggested one, then focus leaves the box and F6 renames.
+        ' The name is typed over the suggested one, and F6 in the box renames.
         Answer(Sub(dialog)
                    Dim box = CType(dialog, fis.Form3).TextBox1
                    box.Focus()
                    box.Select(box.Text.LastIndexOf("\") + 1, box.Text.Length)
                    Keyboard(dialog, "type kid.jpg")
                    WaitFor(Function() box.Text.EndsWith("\kid.jpg"), "the name is typed into the box")
-                   CType(dialog, fis.Form3).Button3.Focus()
-                   Keyboard(dialog, "key F6")
+                   KeyboardAnswers(dialog, "key F6")
                End Sub)
         SendIntoClash(form, one, False)
         Assert.Equal({"kid.jpg", "s.jpg"}, Names(one))
 
-        Answer(Answered(Keys.D))
+        ' The next dialog answers its keys, though the last one was closed from the name box.
+        Answer(Sub(dialog) KeyboardAnswers(dialog, "key d"))
         SendIntoClash(form, one, False)
         Assert.Equal({"s.jpg"}, Names(one))
         Assert.False(File.Exists(source))
