@@ -43,7 +43,8 @@ Public Class SendTests
 
     ''' <summary>
     ''' Works the dialog's keyboard as a user does. A dialog that the keys leave unanswered is
-    ''' closed after a while, so that the test fails on its files instead of waiting in it.
+    ''' closed after a while, so that the test fails on its files instead of waiting in it. The
+    ''' reused form keeps the answer of its last opening, so that answer is cleared first.
     ''' </summary>
     Private Shared Sub KeyboardAnswers(dialog As Form, keys As String)
         dialog.DialogResult = DialogResult.None
