@@ -268,8 +268,11 @@ Public Class Form1
                 ' Callers that remove several grid files in one pass count up the removals already
                 ' queued. Each earlier removal shifts later list positions down by one. For
                 ' example, with files 5 and 8 checked, after 5 is removed the old 8 sits at 7 = 8
-                ' - 1.
-                curArrayOfFileNames = RemoveFileInArray(Of String)(curArrayOfFileNames, numberInCurFileArray - countTiSkipedDimItems)
+                ' - 1. On a page that wraps from the last files back to file 0, removals earlier in
+                ' the pass may lie after this file, so a file not found there is looked up by name.
+                Dim indexInList As Integer = numberInCurFileArray - countTiSkipedDimItems
+                If indexInList < 0 OrElse Not curArrayOfFileNames(indexInList) = sourceFileName Then indexInList = Array.IndexOf(curArrayOfFileNames, sourceFileName)
+                curArrayOfFileNames = RemoveFileInArray(Of String)(curArrayOfFileNames, indexInList)
                 countOfFiles = countOfFiles - 1
                 ' Clamps the position after the list shrinks. With no files left this gives -1,
                 ' and the display code checks countOfFiles before indexing.
