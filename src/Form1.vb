@@ -109,13 +109,13 @@ Public Class Form1
 
         Dim curFileName As String
         curFileName = curArrayOfFileNames(curFileNumberHere)
-        ' The ready flag is cleared first and set again only after a successful load, so a failed
-        ' or skipped load leaves it False. The display code then falls back to loading PictureBox1
-        ' itself.
-        thisReadyFlag = False
-        ' A box that already holds this file is not reloaded. Paths containing ".GIF" anywhere, in
-        ' any letter case, are never preloaded.
+        ' A box that already holds this file is not reloaded, and keeps its ready flag. Paths
+        ' containing ".GIF" anywhere, in any letter case, are never preloaded.
         If Not curFileName = thisPictureFileName And InStr(UCase(curFileName), ".GIF", CompareMethod.Text) = 0 Then
+            ' The ready flag is cleared first and set again only after a successful load, so a
+            ' failed load leaves it False. The display code then falls back to loading PictureBox1
+            ' itself.
+            thisReadyFlag = False
             Dim streamForRead As System.IO.FileStream = Nothing
             Try
                 If Not curPictureBox.image Is Nothing Then
@@ -818,15 +818,15 @@ Public Class Form1
             ' list is not empty.
             If picViewMode = 0 And Not skipNSFiles And preCashingIsEnabled And flagOfPictureModeNotVideo And Not countOfFiles = 0 Then
                 curFileNumberInCash = curFileNumber
-                ' The neighbour task runs once here on the UI thread, and then again on a fresh
-                ' background thread.
+                ' The neighbour task runs once here on the UI thread, and then again from a fresh
+                ' background thread, which hands it to the UI thread since it sets the boxes.
                 imageCashingThreadTask()
                 ' A prefetch thread still running for an earlier file is aborted before the next
                 ' one starts.
                 If Not treadOfImagesCashing Is Nothing Then
                     treadOfImagesCashing.Abort()
                 End If
-                treadOfImagesCashing = New System.Threading.Thread(AddressOf imageCashingThreadTask)
+                treadOfImagesCashing = New System.Threading.Thread(Sub() BeginInvoke(New MethodInvoker(AddressOf imageCashingThreadTask)))
                 treadOfImagesCashing.Name = "FIS_imageCashing"
                 treadOfImagesCashing.IsBackground = True
                 treadOfImagesCashing.Start()
