@@ -256,10 +256,13 @@ Public Class Form1
             countOfFilesReadyForThreadAction = 0
         End If
         ' addMode is used by undo to put a returned file back into the list at the current
-        ' position. The count grows by one.
+        ' position. The count grows by one. A copied file that stayed in the list
+        ' (flagToExcludeCopyedFiles off) is not put in a second time.
         If addMode Then
-            curArrayOfFileNames = AddFileInArray(curArrayOfFileNames, targetFileName, curFileNumber)
-            countOfFiles = countOfFiles + 1
+            If Array.IndexOf(curArrayOfFileNames, targetFileName, 0, countOfFiles) < 0 Then
+                curArrayOfFileNames = AddFileInArray(curArrayOfFileNames, targetFileName, curFileNumber)
+                countOfFiles = countOfFiles + 1
+            End If
         Else
             ' Action "4" never removes from the list, and copies ("2") remove only when
             ' flagToExcludeCopyedFiles is set. Deletes and moves always take the file out of the

@@ -229,10 +229,12 @@ Public Class SendTests
         Assert.EndsWith(" from 3", form.Label2.Text)
 
         Global.fis.Globals.copyMode = True
+        Global.fis.Globals.flagToExcludeCopyedFiles = False
         Key(form, Keys.D1)
         Assert.Single(Names(one))
         form.Button6.PerformClick()
         Assert.Empty(Names(one))
+        Assert.EndsWith(" from 3", form.Label2.Text)
         Key(form, Keys.F12)
         Assert.Equal("! No history about moved/copyed files", form.StatusL.Text)
     End Sub
