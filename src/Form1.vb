@@ -274,7 +274,7 @@ Public Class Form1
                 ' - 1. On a page that wraps from the last files back to file 0, removals earlier in
                 ' the pass may lie after this file, so a file not found there is looked up by name.
                 Dim indexInList As Integer = numberInCurFileArray - countTiSkipedDimItems
-                If indexInList < 0 OrElse Not curArrayOfFileNames(indexInList) = sourceFileName Then indexInList = Array.IndexOf(curArrayOfFileNames, sourceFileName)
+                If indexInList < 0 OrElse Not curArrayOfFileNames(indexInList) = sourceFileName Then indexInList = Array.IndexOf(curArrayOfFileNames, sourceFileName, 0, countOfFiles)
                 curArrayOfFileNames = RemoveFileInArray(Of String)(curArrayOfFileNames, indexInList)
                 countOfFiles = countOfFiles - 1
                 ' Clamps the position after the list shrinks. With no files left this gives -1,
