@@ -1863,7 +1863,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
+    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
         flagOfPictureModeNotVideo = False
         gopictureModeNotVideo()
         ReadFileOrReState(99, True)
@@ -2403,7 +2403,7 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonPicVid.CheckedChanged
+    Private Sub RadioButtonPicVid_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButtonPicVid.CheckedChanged
         flagOfPictureModeNotVideo = True
         picViewMode = 0
         gopictureModeNotVideo()
