@@ -354,7 +354,7 @@ Public Class Form1
 
             Dim picNumberHere As Integer
             Dim readModeAtStart As Integer = readMode
-            Dim saveSnagCurFileNumber As Integer
+            Dim savedCurFileNumber As Integer
 
             ' Deletes every checked, filled box in fill order. delCounter doubles as the
             ' list-index shift for each later removal.
@@ -462,7 +462,7 @@ Public Class Form1
             ' 999999 is a sentinel that no real file number matches, so the first box always
             ' reads.
             numberOfPictureOfLastRead = 999999
-            saveSnagCurFileNumber = curFileNumber
+            savedCurFileNumber = curFileNumber
             Dim X_Dim As Integer
             Dim Y_Dim As Integer
             For X_Dim = countOfPicBoxsAt_X_dimZInt To countOfPicBoxsAt_X_dimLessInt Step increasingDeclinInd
@@ -518,17 +518,17 @@ Public Class Form1
             ' back it stays where the last read left it, which is the file in box 0. For example,
             ' on a 3x2 grid starting at 12, Previous fills the boxes from the last to the first
             ' with 11 down to 6 and leaves curFileNumber at 6.
-            If Not readMode = 2 Then curFileNumber = saveSnagCurFileNumber
+            If Not readMode = 2 Then curFileNumber = savedCurFileNumber
 
-            Dim curFileNumberHistory As String
+            Dim lastFileNumberOfPage As String
             ' The upper number is the first file plus the grid size. For example, starting at
             ' index 6 on a 3x2 grid with 20 files shows "Files 7-12 from 20".
-            curFileNumberHistory = (curFileNumber + countOfPicBoxsAt_X_dim * countOfPicBoxsAt_Y_dim).ToString
+            lastFileNumberOfPage = (curFileNumber + countOfPicBoxsAt_X_dim * countOfPicBoxsAt_Y_dim).ToString
             If Not countOfFiles = 0 Then
                 If lngRus Then
-                    Label2.Text = "Файлы с " + (curFileNumber + 1).ToString + " по " + curFileNumberHistory + " из " + countOfFiles.ToString
+                    Label2.Text = "Файлы с " + (curFileNumber + 1).ToString + " по " + lastFileNumberOfPage + " из " + countOfFiles.ToString
                 Else
-                    Label2.Text = "Files " + (curFileNumber + 1).ToString + "-" + curFileNumberHistory + " from " + countOfFiles.ToString
+                    Label2.Text = "Files " + (curFileNumber + 1).ToString + "-" + lastFileNumberOfPage + " from " + countOfFiles.ToString
                 End If
             End If
         End If
@@ -538,7 +538,7 @@ Public Class Form1
     ''' single-view PictureBox1.
     ''' </summary>
     Private Sub ReadFileOrReStateInFor(ByVal readMode, ByVal curPictureBox, ByVal refreshOnly, ByVal nomessages, ByVal samePicture)
-        Dim flagOrichekAbort As Boolean = False
+        Dim flagFileIsMovingBack As Boolean = False
         If curPictureBox Is Nothing Then
             curPictureBox = PictureBox1
         End If
@@ -640,7 +640,7 @@ Public Class Form1
                 End If
 
             Case 98
-                flagOrichekAbort = True
+                flagFileIsMovingBack = True
 
 
         End Select
@@ -760,7 +760,7 @@ Public Class Form1
                 Catch ex As Exception
                     ' readMode 98 is used right after undo queues the moves back, before they run.
                     ' A failure to show the file is then expected and only noted in Label3.
-                    If Not flagOrichekAbort Then
+                    If Not flagFileIsMovingBack Then
                         MsgBox("ERR3:" + ex.Message)
                     Else
                         If Not nomessages Then
@@ -1975,13 +1975,13 @@ Public Class Form1
 
     Private Sub actOnKeyMoveOrCopy(ByVal moveSec As Integer)
 
-        Dim fromDestinationFolder As String
+        Dim folderForTargeting As String
         Dim textKey As String
         ' Slots 1-10 come from keys 1-9 and 0. Slot 10 is shown to the user as key "0".
-        fromDestinationFolder = moveOnKey(moveSec)
+        folderForTargeting = moveOnKey(moveSec)
         textKey = moveSec.ToString
         If textKey = "10" Then textKey = "0"
-        If fromDestinationFolder = "" Then
+        If folderForTargeting = "" Then
             If lngRus Then
                 StatusL.Text = "! Нет каталога-получателя для клавиши #" + textKey
             Else
@@ -1997,7 +1997,7 @@ Public Class Form1
             historyCountOfActions = 0
 
             Dim saveSnagCopyMove As Integer = 0
-            Dim cursOrOnPB As Integer = 0
+            Dim countTiSkipedDimItems As Integer = 0
             ' repeatForAllMatches is reset for every key press, so an "apply to all" answer in
             ' Form3 covers one batch at most.
             repeatForAllMatches = False
@@ -2011,7 +2011,7 @@ Public Class Form1
 
                     End If
                 End If
-                saveSnagCopyMove = MoveOrCopyAction(curFileName, fromDestinationFolder, textKey, moveSec, curFileNumber, cursOrOnPB)
+                saveSnagCopyMove = MoveOrCopyAction(curFileName, folderForTargeting, textKey, moveSec, curFileNumber, countTiSkipedDimItems)
             Else
                 Dim CTRLinLoop As Boolean = False
                 ' GetAsyncKeyState returns non-zero while the key is held. Holding Ctrl applies
@@ -2035,10 +2035,10 @@ Public Class Form1
                             .SizeMode = PictureBoxSizeMode.Zoom
                         End With
 
-                        saveSnagCopyMove = saveSnagCopyMove + MoveOrCopyAction(picBoxesSavedFileName(i), fromDestinationFolder, textKey, moveSec, picBoxesSavedNumber(i), cursOrOnPB)
-                        ' cursOrOnPB counts the files queued so far in this pass and is passed on
-                        ' as the list-index shift for later removals.
-                        cursOrOnPB = cursOrOnPB + 1
+                        saveSnagCopyMove = saveSnagCopyMove + MoveOrCopyAction(picBoxesSavedFileName(i), folderForTargeting, textKey, moveSec, picBoxesSavedNumber(i), countTiSkipedDimItems)
+                        ' countTiSkipedDimItems counts the files queued so far in this pass and is passed
+                        ' on as the list-index shift for later removals.
+                        countTiSkipedDimItems = countTiSkipedDimItems + 1
 
                         picBoxesIsChecked(i) = False
                     End If
@@ -2284,8 +2284,8 @@ Public Class Form1
                     Dim fileExt As String
                     fileExt = fileInfoCurSourceFileName.Extension
                     Dim fileNameShort As String
-                    Dim fileNameWithOutExt As String = fileInfoCurSourceFileName.Name
-                    fileNameShort = fileNameWithOutExt.Substring(0, Len(fileNameWithOutExt) - Len(fileExt))
+                    Dim fileNameWithExt As String = fileInfoCurSourceFileName.Name
+                    fileNameShort = fileNameWithExt.Substring(0, Len(fileNameWithExt) - Len(fileExt))
                     Dim fileComplect As Integer
                     ' Renaming appends a number before the extension and takes the first free
                     ' name. For example, img.jpg becomes img0.jpg, then img1.jpg, and so on up to
