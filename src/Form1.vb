@@ -189,10 +189,8 @@ Public Class Form1
             Else
                 StatusL.Text = "Folder selected " + folderOfFiles
             End If
-            ' An unassigned Color is Color.Empty, which returns the label to its default
-            ' background colour.
-            Dim coloOld As Color
-            StatusL.BackColor = coloOld
+            ' Color.Empty returns the label to its default background colour.
+            StatusL.BackColor = Color.Empty
         End If
         Form2.TopMost = flagTopOfForm2
     End Sub
@@ -559,8 +557,6 @@ Public Class Form1
                     curFileNumber = countOfFiles - 1
                 End If
             Case 0
-                Dim coloOld As Color
-
                 If Not nomessages Then
                     If lngRus Then
                         StatusL.Text = "Чтение каталога.. ждите!"
@@ -594,7 +590,7 @@ Public Class Form1
                     MsgBox("ERR1: " + ex.Message)
                 End Try
 
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
 
 
             Case 2
@@ -1312,9 +1308,7 @@ Public Class Form1
     End Sub
 
     Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        Dim coloOld As Color
-
-        StatusL.BackColor = coloOld
+        StatusL.BackColor = Color.Empty
         keybUse(e)
     End Sub
 
@@ -1368,9 +1362,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "First file from folder"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Case Keys.End, Keys.E, Keys.L, Keys.BrowserStop
                 If picViewMode = 0 Then
                     ' One past the end is clamped to the last file by the 99 redisplay.
@@ -1386,9 +1378,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "Last file in foder"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Case Keys.D, Keys.Delete
                 ' Ctrl+D in the grid is left to the Ctrl block below.
                 If Not (e.KeyCode = Keys.D And e.Modifiers = Keys.Control And flagOfPictureModeNotVideo And Not picViewMode = 0) Then
@@ -1556,9 +1546,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "-10 files"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Case Keys.S
                 curFileNumber = curFileNumber + 10
                 If curFileNumber > countOfFiles - 1 Then
@@ -1575,9 +1563,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "+10 files"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Case Keys.X
                 curFileNumber = curFileNumber + 100
                 If curFileNumber > countOfFiles - 1 Then
@@ -1592,9 +1578,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "+100 files"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Case Keys.Q
                 curFileNumber = curFileNumber - 100
                 If curFileNumber < 0 Then
@@ -1609,9 +1593,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "-100 files"
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
 
             Case Keys.F
                 If Not flagOfPictureModeNotVideo Then
@@ -1687,8 +1669,7 @@ Public Class Form1
                                 Else
                                     StatusL.Text = "Selected file: " + picBoxesSavedFileName(cursOrOnPB) + " Checked: " + countOfCheckedPics.ToString
                                 End If
-                                Dim coloOld As Color
-                                StatusL.BackColor = coloOld
+                                StatusL.BackColor = Color.Empty
                             Else
                                 countOfCheckedPics = countOfCheckedPics - 1
                                 picBoxes(cursOrOnPB).SizeMode = PictureBoxSizeMode.Zoom
@@ -1721,8 +1702,6 @@ Public Class Form1
         If ClickM Then
             Dim fd As New FolderBrowserDialog
             fd.SelectedPath = TextBox1.Text
-            Dim keybString As String
-            keybString = e.keycode
             If Not ClickC Then
                 If flagOfPictureModeNotVideo And Not picViewMode = 0 Then
                     If lngRus Then
@@ -1996,7 +1975,6 @@ Public Class Form1
             ' press.
             historyCountOfActions = 0
 
-            Dim saveSnagCopyMove As Integer = 0
             Dim countTiSkipedDimItems As Integer = 0
             ' repeatForAllMatches is reset for every key press, so an "apply to all" answer in
             ' Form3 covers one batch at most.
@@ -2011,7 +1989,7 @@ Public Class Form1
 
                     End If
                 End If
-                saveSnagCopyMove = MoveOrCopyAction(curFileName, folderForTargeting, textKey, moveSec, curFileNumber, countTiSkipedDimItems)
+                MoveOrCopyAction(curFileName, folderForTargeting, textKey, moveSec, curFileNumber, countTiSkipedDimItems)
             Else
                 Dim CTRLinLoop As Boolean = False
                 ' GetAsyncKeyState returns non-zero while the key is held. Holding Ctrl applies
@@ -2035,7 +2013,7 @@ Public Class Form1
                             .SizeMode = PictureBoxSizeMode.Zoom
                         End With
 
-                        saveSnagCopyMove = saveSnagCopyMove + MoveOrCopyAction(picBoxesSavedFileName(i), folderForTargeting, textKey, moveSec, picBoxesSavedNumber(i), countTiSkipedDimItems)
+                        MoveOrCopyAction(picBoxesSavedFileName(i), folderForTargeting, textKey, moveSec, picBoxesSavedNumber(i), countTiSkipedDimItems)
                         ' countTiSkipedDimItems counts the files queued so far in this pass and is passed
                         ' on as the list-index shift for later removals.
                         countTiSkipedDimItems = countTiSkipedDimItems + 1
@@ -2522,9 +2500,7 @@ Public Class Form1
                 Else
                     StatusL.Text = "Selected file: " + picBoxesSavedFileName(cursOrOnP) + " Checked: " + countOfCheckedPics.ToString
                 End If
-                Dim coloOld As Color
-
-                StatusL.BackColor = coloOld
+                StatusL.BackColor = Color.Empty
             Else
                 countOfCheckedPics = countOfCheckedPics - 1
                 curPictureBox.SizeMode = PictureBoxSizeMode.Zoom
