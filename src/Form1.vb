@@ -761,9 +761,9 @@ Public Class Form1
                     Else
                         If Not nomessages Then
                             If lngRus Then
-                                Label3.Text = "Файл " + curFileName.ToString + " перемещается назад операционной системой."
+                                Label3.Text = "Файл " + curFileName + " перемещается назад операционной системой."
                             Else
-                                Label3.Text = "File " + curFileName.ToString + " moving back by OS."
+                                Label3.Text = "File " + curFileName + " moving back by OS."
                             End If
                         End If
                     End If
@@ -1210,7 +1210,7 @@ Public Class Form1
             For j = 0 To 10
                 ' Each key slot is saved separately so one failure does not stop the rest.
                 Try
-                    SaveSetting(appName, secName, "MoveOn" + j.ToString, moveOnKey(j).ToString)
+                    SaveSetting(appName, secName, "MoveOn" + j.ToString, moveOnKey(j))
                 Catch ex As Exception
                 End Try
 

@@ -119,7 +119,7 @@ Public Class Form3
         ' For target "photo.jpg" this tries "photo0.jpg", "photo1.jpg" and so on; if all 10000
         ' exist, n stays at the last one tried.
         For N1 = 0 To 9999
-            n = "" & myExistFile.Directory.ToString & "\" & shortName & N1.ToString & ext
+            n = myExistFile.Directory.ToString & "\" & shortName & N1.ToString & ext
             myExistFile = My.Computer.FileSystem.GetFileInfo(n)
             If myExistFile.Exists = False Then
                 Exit For
