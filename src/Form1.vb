@@ -1347,11 +1347,11 @@ Public Class Form1
         Dim ClickC As Boolean = False
         Select Case e.KeyCode
 
-            Case Keys.N, Keys.Next, Keys.Next, Keys.Space, Keys.Right, Keys.BrowserForward
+            Case Keys.N, Keys.PageDown, Keys.Space, Keys.Right, Keys.BrowserForward
                 StatusL.Text = ""
                 ReadFileOrReState(1)
 
-            Case Keys.P, Keys.Prior, Keys.Left, Keys.B, Keys.BrowserBack
+            Case Keys.P, Keys.PageUp, Keys.Left, Keys.B, Keys.BrowserBack
                 StatusL.Text = ""
                 ReadFileOrReState(2)
             Case Keys.Home, Keys.H, Keys.BrowserHome
