@@ -2248,16 +2248,14 @@ Public Class Form1
                     AddFILEIOActionInArrayForThread(curFileNameSource, "1", , curFileNumberHere, , countTiSkipedDimItems)
                     ' A duplicate deletes the source, and setting the code to 1 then stops a move
                     ' or copy from also being queued.
-                    If newExistFlag = 5 Then
-                        newExistFlag = 1
-                        If lngRus Then
-                            StatusL.Text = "Файл удален (#" + textKey + "): " + curFileNameSource
-                        Else
-                            StatusL.Text = "File deleted (#" + textKey + "): " + curFileNameSource
-                        End If
-                        existAction = 0
-                        StatusL.BackColor = coloRed
+                    newExistFlag = 1
+                    If lngRus Then
+                        StatusL.Text = "Файл удален (#" + textKey + "): " + curFileNameSource
+                    Else
+                        StatusL.Text = "File deleted (#" + textKey + "): " + curFileNameSource
                     End If
+                    existAction = 0
+                    StatusL.BackColor = coloRed
                 ElseIf newExistFlag = 3 Then
                     Dim fileExt As String
                     fileExt = fileInfoCurSourceFileName.Extension
